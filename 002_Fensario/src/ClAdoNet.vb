@@ -1,0 +1,105 @@
+Friend Class ClAdoNet
+    Private lsSQL As String
+    Private loDT As New DataTable
+    Private liIndex As Integer
+    Public WriteOnly Property propSQL As String
+        Set(value As String)
+            lsSQL = value
+        End Set
+    End Property
+    Public Function funcQuery(Optional hiTimeOut As Integer = -1) As Boolean
+        Dim llRet As Boolean = False
+        Try
+            ' The cursor goes back to row 0 and the previous result is dropped before the query
+            ' runs, even when the query then fails.
+            liIndex = 0
+            If Not IsNothing(loDT) Then
+                loDT.Dispose()
+                loDT = Nothing
+                loDT = New DataTable
+            End If
+            Dim loCommand As New Data.OleDb.OleDbCommand(lsSQL, goConnect)
+            ' -1 keeps the provider's default timeout; 0 means wait with no limit.
+            If hiTimeOut > -1 Then loCommand.CommandTimeout = hiTimeOut
+            Dim loAdp As New Data.OleDb.OleDbDataAdapter(loCommand)
+            loAdp.Fill(loDT)
+            loAdp.Dispose()
+            loCommand.Dispose()
+            llRet = True
+        Catch ex As Exception
+        End Try
+        Return llRet
+    End Function
+    Public ReadOnly Property propDBCount As Integer
+        Get
+            Dim liRet As Integer = 0
+            Try
+                liRet = loDT.Rows.Count
+            Catch ex As Exception
+            End Try
+            Return liRet
+        End Get
+    End Property
+    ''' <summary>
+    ''' Returns True once the cursor is on the last row or the table can't be read, so True means
+    ''' end of data; it returns False only after advancing one row.
+    ''' </summary>
+    Public Function funcNext() As Boolean
+        Dim llRet As Boolean = False
+        Try
+            If liIndex < loDT.Rows.Count - 1 Then
+                liIndex += 1
+            Else
+                llRet = True
+            End If
+        Catch ex As Exception
+            llRet = True
+        End Try
+        Return llRet
+    End Function
+    Default Public Property propFields(hsName As String) As Object
+        Get
+            ' Throws when the table has no rows, because row 0 does not exist.
+            Dim loRet As Object = loDT.Rows(liIndex).Item(hsName)
+            Return loRet
+        End Get
+        Set(value As Object)
+            loDT.Rows(liIndex).Item(hsName) = value
+        End Set
+    End Property
+    Public ReadOnly Property propFieldMax As Integer
+        Get
+            Dim liRet As Integer = loDT.Columns.Count
+            Return liRet
+        End Get
+    End Property
+    Public ReadOnly Property propFieldName(hlField As Integer) As Object
+        Get
+            ' Returns the DataColumn itself; read ColumnName for the text.
+            Dim loRet As Object = loDT.Columns.Item(hlField)
+            Return loRet
+        End Get
+    End Property
+    Public ReadOnly Property propFieldNo(hlField As Integer) As Object
+        Get
+            Dim loRet As Object = loDT.Rows(liIndex).Item(hlField)
+            Return loRet
+        End Get
+    End Property
+    Public Function funcSQL() As Boolean
+        Dim llRet As Boolean = funcAdoExecSQL(lsSQL)
+        Return llRet
+    End Function
+    Private Sub Class_Initialize_Renamed()
+        liIndex = 0
+    End Sub
+    Public Sub New()
+        MyBase.New()
+        Class_Initialize_Renamed()
+    End Sub
+    Private Sub Class_Terminate_Renamed()
+        If loDT IsNot Nothing Then
+            loDT = Nothing
+        End If
+    End Sub
+End Class
