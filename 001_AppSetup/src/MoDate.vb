@@ -45,7 +45,7 @@ Module MoDate
             Case 0                                      '0:Date型
                 viY = Year(CDate(hvDate))
                 viM = Month(CDate(hvDate))
-                viD = Day(CDate(hvDate))
+                viD = DateAndTime.Day(CDate(hvDate))
             Case 1                                      '1:西暦文字型[yyyymmdd]
                 Dim vsWork3 As String
                 ' Putting the template in front of the value lets a short value still fill the
@@ -177,15 +177,15 @@ Module MoDate
             Case "Y"
                 vDateX = funcDate(viY & "/" & viM & "/" & viD)
                 vDateX = DateAdd(DateInterval.Year, funcDbl(hiAdd), vDateX)
-                viY = Year(vDateX) : viM = Month(vDateX) : viD = Day(vDateX)
+                viY = Year(vDateX) : viM = Month(vDateX) : viD = DateAndTime.Day(vDateX)
             Case "M"
                 vDateX = funcDate(viY & "/" & viM & "/" & viD)
                 vDateX = DateAdd(DateInterval.Month, funcDbl(hiAdd), vDateX)
-                viY = Year(vDateX) : viM = Month(vDateX) : viD = Day(vDateX)
+                viY = Year(vDateX) : viM = Month(vDateX) : viD = DateAndTime.Day(vDateX)
             Case "D"
                 vDateX = funcDate(viY & "/" & viM & "/" & viD)
                 vDateX = DateAdd(DateInterval.Day, funcDbl(hiAdd), vDateX)
-                viY = Year(vDateX) : viM = Month(vDateX) : viD = Day(vDateX)
+                viY = Year(vDateX) : viM = Month(vDateX) : viD = DateAndTime.Day(vDateX)
         End Select
 
         ' Only the year moves back for months before hiNenDoM; month and day stay. With hiNenDoM =

@@ -57,7 +57,7 @@ Friend Class ClAdoNet
         End Try
         Return llRet
     End Function
-    Default Public Property propFields(hsName As String) As Object
+    Default Public Property ffldItem(hsName As String) As Object
         Get
             ' Throws when the table has no rows, because row 0 does not exist.
             Dim loRet As Object = loDT.Rows(liIndex).Item(hsName)

@@ -954,7 +954,7 @@ Public Class FoFmgsys
 
       ' The new ID is the highest existing ID plus one, for example 41 gives 42. If the query
       ' fails, llNew stays 0 and nothing is inserted.
-      lsSql = "SELECT MAX(ID) AS 最大 FROM TBL_管理情報"
+      lsSql = "SELECT MAX(ＩＤ) AS 最大 FROM TBL_管理情報"
       .propSQL = lsSql
 
       If .funcQuery(-1) Then
