@@ -49,6 +49,8 @@ Module MoGamen
             ' than close; execution then resumes here. A form that is already visible is not shown
             ' again, only closed.
             hoForm.ShowDialog()
+            ' Mono leaves the caller disabled when a modal form ends by Hide, as the helpers below do.
+            If loOldForm IsNot Nothing Then loOldForm.Enabled = True
         End If
         '------------------------
         '   呼び出しフォーム閉じる
