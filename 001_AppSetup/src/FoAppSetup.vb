@@ -23,8 +23,9 @@ Public Class FoAppSetup
             'セットアップ先を選択
             LC_MSG = "セットアップ先を選択して下さい。"
 
-            LC_Folder = MoFile.funcFolderGet(LC_MSG, "::{20D04FE0-3AEA-1069-A2D8-08002B30309D}")
-            ' A blank result, such as a cancelled dialog, ends the setup silently with no message.
+            ' The dialog starts at My Computer; a cancelled dialog gives back the blank default, which
+            ' ends the setup silently with no message.
+            LC_Folder = MoFile.funcFolderGet(LC_MSG, "")
             If Trim(LC_Folder) <> "" Then
 
                 ' With the folder "D:\Apps" and the title "Assets" this gives "D:\Apps\Assets":

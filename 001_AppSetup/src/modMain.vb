@@ -140,12 +140,13 @@ Module MoShell
     Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     Public Function funcExplore(Optional ByRef hsDir As String = "") As Boolean
-        ' An empty path is passed to ShellExecute unchanged.
-        ShellExecute(0, "explore", hsDir, vbNullString, vbNullString, SW_SHOWDEFAULT)
+        ' An empty path is passed to ShellExecute unchanged. Empty parameters and folder mean the
+        ' same to ShellExecute as none; Mono's marshalling fails on a Nothing string here.
+        ShellExecute(0, "explore", hsDir, "", "", SW_SHOWDEFAULT)
     End Function
 
     Public Function funcUrl(Optional ByRef hsUrl As String = "") As Boolean
-        ShellExecute(0, "open", hsUrl, vbNullString, vbNullString, SW_SHOWDEFAULT)
+        ShellExecute(0, "open", hsUrl, "", "", SW_SHOWDEFAULT)
     End Function
 
 End Module
