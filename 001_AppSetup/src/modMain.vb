@@ -1,3 +1,5 @@
+Imports System.Runtime.InteropServices
+
 Module MoMsgBox
 
 #Region "エラーメッセージ"
@@ -137,16 +139,17 @@ Module MoShell
     Const SW_SHOWNOACTIVATE As Short = 4
     Const SW_SHOWNORMAL As Short = 1
 
-    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+    ' The strings go as plain ANSI strings (LPStr): Mono's default for a Declare copies them back
+    ' by their length in characters, which fails on multi-byte text and on Nothing.
+    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpOperation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFile As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpParameters As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     Public Function funcExplore(Optional ByRef hsDir As String = "") As Boolean
-        ' An empty path is passed to ShellExecute unchanged. Empty parameters and folder mean the
-        ' same to ShellExecute as none; Mono's marshalling fails on a Nothing string here.
-        ShellExecute(0, "explore", hsDir, "", "", SW_SHOWDEFAULT)
+        ' An empty path is passed to ShellExecute unchanged.
+        ShellExecute(0, "explore", hsDir, vbNullString, vbNullString, SW_SHOWDEFAULT)
     End Function
 
     Public Function funcUrl(Optional ByRef hsUrl As String = "") As Boolean
-        ShellExecute(0, "open", hsUrl, "", "", SW_SHOWDEFAULT)
+        ShellExecute(0, "open", hsUrl, vbNullString, vbNullString, SW_SHOWDEFAULT)
     End Function
 
 End Module
@@ -160,15 +163,16 @@ Module MoType
     ' （通常のエントリ）
     Private Declare Function lstrlen Lib "kernel32" Alias _
       "lstrlenA" (ByVal lpString As String) As Integer
+    ' LPStr as for ShellExecute: an INI value or path in Japanese must pass under Mono too.
     Private Declare Function GetPrivateProfileString Lib "kernel32" Alias _
-      "GetPrivateProfileStringA" (ByVal lpAppName As String, _
-      ByVal lpKeyName As String, ByVal lpDefault As String, _
+      "GetPrivateProfileStringA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpAppName As String, _
+      <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDefault As String, _
       ByVal lpReturnedString As System.Text.StringBuilder, _
-      ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+      ByVal nSize As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
     Private Declare Function WritePrivateProfileString Lib "kernel32" Alias _
-      "WritePrivateProfileStringA" (ByVal lpAppName As String, _
-      ByVal lpKeyName As String, ByVal lpString As String, _
-      ByVal lpFileName As String) As Integer
+      "WritePrivateProfileStringA" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpAppName As String, _
+      <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpString As String, _
+      <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Integer
 
     '/// <summary>
     '/// Format
