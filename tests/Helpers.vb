@@ -46,13 +46,13 @@ Friend Module Helpers
                 Exit For
             End If
         Next
-        If loAnswers.Count = 0 Then loTimer.Stop()
     End Sub
 
     ''' <summary>A fresh start for each test: no queued answers, nothing shown.</summary>
     Friend Sub subReset()
         loAnswers.Clear()
         lsShown.Clear()
+        loTimer.Start()
     End Sub
 
     ''' <summary>Runs the window messages for a while, as the program's own loop would.</summary>

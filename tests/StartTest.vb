@@ -1,0 +1,15 @@
+Public Class StartTest
+
+    <Fact>
+    Public Sub StartTakesTheTitleStartsTheTrialAndFillsTheList()
+        Using loApp As New FensarioApp("INSERT INTO TBL_管理情報 (ＩＤ,名称上段,名称下段) VALUES (1,'山田','太郎');", "[FORM]" & vbCrLf & "TITLE=資産台帳" & vbCrLf)
+            Dim loMain = loApp.funcOpen()
+            Assert.Equal("資産台帳", loMain.Text)
+            Assert.Contains("ライセンスキー", lsShown.Single)
+            Assert.Equal(Format(Now, "yyyy/MM/dd"), AppSetup.MoType.funcIniGet("LISENCE", "DATE", loApp.lsFolder & "\FMGSYS.INI"))
+            Assert.True(loMain.Visible)
+            Assert.Equal(New Object() {"山田 太郎"}, loMain.LST_List.Items.Cast(Of Object).ToArray)
+        End Using
+    End Sub
+
+End Class
