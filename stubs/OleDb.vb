@@ -180,13 +180,13 @@ Namespace Global.System.Data.OleDb
         End Sub
     End Class
 
-    ''' <summary>Jet's StrConv(text, conversion), as on a Japanese system.</summary>
+    ''' <summary>Jet's StrConv(text, conversion), in the locale of the machine, as Jet does.</summary>
     <SqliteFunction(Name:="StrConv", Arguments:=2, FuncType:=FunctionType.Scalar)>
     Friend Class JetStrConv
         Inherits SqliteFunction
         Public Overrides Function Invoke(args() As Object) As Object
             If IsDBNull(args(0)) Then Return DBNull.Value
-            Return StrConv(CStr(args(0)), CType(CInt(args(1)), VbStrConv), 1041)
+            Return Global.Fensario.MoStrConv.StrConv(CStr(args(0)), CType(CInt(args(1)), VbStrConv))
         End Function
     End Class
 

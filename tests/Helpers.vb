@@ -29,9 +29,15 @@ Friend Module Helpers
         loTimer.Start()
     End Sub
 
+    Private loSeen As New Dictionary(Of Form, DateTime)
+
     Private Sub loTimer_Tick(sender As Object, e As EventArgs) Handles loTimer.Tick
         For Each loForm As Form In Application.OpenForms
             If loForm.Modal AndAlso loForm.Visible Then
+                ' A dialog is answered once it is active (its Activated handlers have run).
+                If Not loSeen.ContainsKey(loForm) Then loSeen(loForm) = DateTime.Now
+                If Form.ActiveForm IsNot loForm AndAlso DateTime.Now < loSeen(loForm).AddSeconds(2) Then Exit For
+                loSeen.Remove(loForm)
                 Dim lsText As String = loForm.Text
                 For Each loField As FieldInfo In loForm.GetType.GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
                     If loField.FieldType Is GetType(String) Then lsText &= "|" & CStr(loField.GetValue(loForm))
@@ -71,6 +77,26 @@ Friend Module Helpers
         Catch ex As TargetInvocationException
             Throw ex.InnerException
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Runs hoAction with a stand-in xdg-open first on PATH, which notes what ShellExecuteA hands
+    ''' it, and gives back those notes.
+    ''' </summary>
+    Friend Function funcOpened(ByVal hoAction As Action) As String
+        Dim lsDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "xdg-open-" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(lsDir)
+        IO.File.WriteAllText(lsDir & "/xdg-open", "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & lsDir & "/opened""" & vbLf)
+        Process.Start("chmod", "+x " & lsDir & "/xdg-open").WaitForExit()
+        Dim lsPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", lsDir & ":" & lsPath)
+        Try
+            hoAction()
+            subPump(1000)
+        Finally
+            Environment.SetEnvironmentVariable("PATH", lsPath)
+        End Try
+        Return If(IO.File.Exists(lsDir & "/opened"), IO.File.ReadAllText(lsDir & "/opened").Trim(), "")
     End Function
 
     Friend Function funcField(ByVal hoTarget As Object, ByVal hsName As String) As Object

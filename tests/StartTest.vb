@@ -12,4 +12,27 @@ Public Class StartTest
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AWrongKeyOrAnExpiredTrialCloses()
+        Using loApp As New FensarioApp("")
+            Dim loMain = loApp.funcOpen("WRONG-KEY")
+            Assert.Contains("ライセンスキーが間違っています。", lsShown(1))
+            Assert.True(loMain.IsDisposed)
+        End Using
+        Using loApp As New FensarioApp("", "[LISENCE]" & vbCrLf & "DATE=" & Format(Now.AddDays(-31), "yyyy/MM/dd") & vbCrLf)
+            Dim loMain = loApp.funcOpen()
+            Assert.Contains("試用期間（３０日）を過ぎています。", lsShown(1))
+            Assert.True(loMain.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AMissingDatabaseIsSaidAndCloses()
+        Using loApp As New FensarioApp(Nothing)
+            Dim loMain = loApp.funcOpen()
+            Assert.Contains(lsShown, Function(s) s.Contains("データベースが存在しません。"))
+            Assert.True(loMain.IsDisposed)
+        End Using
+    End Sub
+
 End Class
