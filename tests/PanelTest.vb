@@ -4,15 +4,16 @@ Imports System.IO
 Public Class PanelTest
 
     <Fact>
-    Public Sub APictureIsCopiedIntoTheRecordsFolder()
+    Public Sub ADroppedPictureIsCopiedIntoTheRecordsFolder()
         Dim lsPicture As String = Path.Combine(Path.GetTempPath(), "写真.png")
         Using loBitmap As New Bitmap(8, 8)
             loBitmap.Save(lsPicture, Imaging.ImageFormat.Png)
         End Using
         Using loApp As New FensarioApp(RecordTest.csRows)
             Dim loMain = loApp.funcOpen()
+            Dim loDrop As New DataObject(DataFormats.FileDrop, New String() {lsPicture})
             Try
-                funcCall(loMain, "subImageCopy", lsPicture)
+                funcCall(loMain, "PIC_Picture_DragDrop", loMain.PIC_Picture, New DragEventArgs(loDrop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
             Catch ex As ArgumentException
                 ' subImageGet then opens it by a path with '\', which Mono's libgdiplus does not take.
             End Try
