@@ -83,6 +83,8 @@ int GetPrivateProfileStringA(const char *section, const char *key, const char *d
     if (size <= 0) { free(text); return 0; }
     n = (int)strlen(found);
     if (n > size - 1) n = size - 1;
+    /* Cut on a whole character: the ANSI code page here is UTF-8. */
+    while (n > 0 && n < (int)strlen(found) && ((unsigned char)found[n] & 0xC0) == 0x80) n--;
     memcpy(out, found, n);
     out[n] = '\0';
     free(text);
