@@ -68,10 +68,8 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbCommand
         Implements IDisposable
         Private loCommand As SqliteCommand
-        Private loConnection As OleDbConnection
 
         Public Sub New(hsSQL As String, hoConnection As OleDbConnection)
-            loConnection = hoConnection
             loCommand = New SqliteCommand(funcJetSQL(hsSQL, hoConnection), hoConnection.loSqlite)
         End Sub
 

@@ -14,7 +14,6 @@ Public Class IniTest
         Assert.Equal("2026/12/01", AppSetup.MoType.funcIniGet("lisence", "date", lsFile))
         Assert.Equal("", AppSetup.MoType.funcIniGet("FORM", "NONE", lsFile))
         Assert.Equal("", AppSetup.MoType.funcIniGet("FORM", "TITLE", lsFile & ".missing"))
-        Console.WriteLine(Application.StartupPath)
     End Sub
 
 End Class
