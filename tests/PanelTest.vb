@@ -4,20 +4,19 @@ Imports System.IO
 Public Class PanelTest
 
     <Fact>
-    Public Sub ADroppedPictureIsCopiedIntoTheRecordsFolder()
+    Public Sub ADroppedPictureIsCopiedShownAndSaved()
         Dim lsPicture As String = Path.Combine(Path.GetTempPath(), "写真.png")
-        Using loBitmap As New Bitmap(8, 8)
+        Using loBitmap As New Bitmap(12, 8)
             loBitmap.Save(lsPicture, Imaging.ImageFormat.Png)
         End Using
         Using loApp As New FensarioApp(RecordTest.csRows)
             Dim loMain = loApp.funcOpen()
             Dim loDrop As New DataObject(DataFormats.FileDrop, New String() {lsPicture})
-            Try
-                funcCall(loMain, "PIC_Picture_DragDrop", loMain.PIC_Picture, New DragEventArgs(loDrop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
-            Catch ex As ArgumentException
-                ' subImageGet then opens it by a path with '\', which Mono's libgdiplus does not take.
-            End Try
+            funcCall(loMain, "PIC_Picture_DragDrop", loMain.PIC_Picture, New DragEventArgs(loDrop, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+
             Assert.True(File.Exists(loApp.lsFolder & "/Data/すずき　ＨＡＮＡＫＯ_2/写真.png"))
+            Assert.Equal(New Size(12, 8), loMain.PIC_Picture.Image.Size)
+            Assert.Equal("写真.png", loApp.funcSql("SELECT 画像 FROM TBL_管理情報 WHERE ＩＤ=2;"))
         End Using
     End Sub
 

@@ -9,10 +9,15 @@ Public Class RecordTest
         "(2,'B-200','すずき','Hanako','06-3333-4444','hanako@example.jp','',0);"
 
     <Fact>
-    Public Sub ChoosingAnEntryShowsTheRecordAndMakesItsFolder()
-        Using loApp As New FensarioApp(csRows)
+    Public Sub ChoosingAnEntryShowsTheRecordAndItsPicture()
+        Using loApp As New FensarioApp(csRows & "UPDATE TBL_管理情報 SET 画像='絵.png' WHERE ＩＤ=1;")
+            Directory.CreateDirectory(loApp.lsFolder & "/Data/山田　太郎_1")
+            Using loBitmap As New Bitmap(6, 4)
+                loBitmap.Save(loApp.lsFolder & "/Data/山田　太郎_1/絵.png", Imaging.ImageFormat.Png)
+            End Using
             Dim loMain = loApp.funcOpen()
             Assert.Equal(New Object() {"すずき Hanako", "山田 太郎"}, loMain.LST_List.Items.Cast(Of Object).ToArray)
+            Assert.Null(loMain.PIC_Picture.Image)
 
             loMain.LST_List.Focus()
             subPump(200)
@@ -24,7 +29,7 @@ Public Class RecordTest
             Assert.Equal("東京都", loMain.TXT_EData3.Text)
             Assert.Equal("taro@example.jp", loMain.TXT_KData3.Text)
             Assert.Equal("2026.12.15", loMain.TXT_KData6.Text)
-            Assert.True(Directory.Exists(loApp.lsFolder & "/Data/山田　太郎_1"))
+            Assert.Equal(New Size(6, 4), loMain.PIC_Picture.Image.Size)
         End Using
     End Sub
 

@@ -1040,7 +1040,8 @@ Public Class FoFmgsys
   ''' can then still be renamed or deleted.
   ''' </summary>
   Private Sub subImageGet(ByVal hoPictureBox As System.Windows.Forms.PictureBox, ByVal hsFilename As String)
-    Dim bmp0 As New Bitmap(hsFilename)
+    ' libgdiplus opens the file itself, past MONO_IOMAP, so it gets the system's own separator.
+    Dim bmp0 As New Bitmap(hsFilename.Replace("\"c, IO.Path.DirectorySeparatorChar))
     Dim bmp1 As New Bitmap(bmp0.Width, bmp0.Height)
     Dim g1 As Graphics = Graphics.FromImage(bmp1)
 
