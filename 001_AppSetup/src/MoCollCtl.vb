@@ -241,19 +241,24 @@ subObjGetEnd:
                     End If
                 Next vlLoop_P
                 '抽出一時データの書込
-                subObjSet(voColRslt, voColSort, funcColGet(voColSort, hsName))
+                ' Added without a key: records with equal sort values all stay, in input order.
+                voColRslt.Add(voColSort)
                 '既抽出データの削除
                 subColDel(hoCol_M, , vlLoop_Q)
             Loop
-            ' voColRslt is keyed by each record's sort value, so records with equal values replace
-            ' each other and only the last one extracted remains.
             hoCol_M = Nothing
             hoCol_M = New Collection
             hoCol_M = voColRslt      '入出出力情報の更新
         End If
-' An error during the sort leaves hoCol_M holding only the records not yet extracted, and the
-' partial result is dropped.
 subObjSortErr:
+        ' After an error mid-sort the records not yet extracted follow those already sorted, so
+        ' none is lost.
+        If voColRslt.Count > 0 And Not hoCol_M Is voColRslt Then
+            For Each voColData In hoCol_M
+                voColRslt.Add(voColData)
+            Next
+            hoCol_M = voColRslt
+        End If
         '情報の解放
         voColRslt = Nothing  '入出力の解放（out[]の基準情報）
         voColSort = Nothing  '並び替えソート情報の解放

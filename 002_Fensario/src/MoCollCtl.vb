@@ -220,9 +220,8 @@ ExitProc:
                     End If
                 Next liLp
 
-                ' The result is keyed by the field value, so for items sharing a value only the
-                ' last one added survives.
-                Call subObjSet(loRtnCol, loColSW, funcColGet(loColSW, hsName))
+                ' Added without a key, so items sharing a value all stay, in input order.
+                Call loRtnCol.Add(loColSW)
                 Call subColDel(hoCol_M, , liLpW)
             End While
 
@@ -233,6 +232,14 @@ ExitProc:
         End If
 
 ErrorHandle:
+        ' After an error mid-sort the items not yet taken follow those already sorted, so none is
+        ' lost.
+        If loRtnCol.Count > 0 And Not hoCol_M Is loRtnCol Then
+            For Each loColS In hoCol_M
+                Call loRtnCol.Add(loColS)
+            Next
+            hoCol_M = loRtnCol
+        End If
         loRtnCol = Nothing
         loColS = Nothing
         loColSS = Nothing
