@@ -2,6 +2,12 @@
 Public Class ModuleTest
 
     <Fact>
+    Public Sub EraDatesAreReadAsDates()
+        Assert.Equal(19890107, AppSetup.MoDate.func西暦("3640107"))
+        Assert.False(AppSetup.MoDate.ckf和暦日付("H01.01.08"))
+    End Sub
+
+    <Fact>
     Public Sub SortKeepsRecordsWithEqualValues()
         Dim loRecords As Collection = funcRecords()
         AppSetup.MoCollCtl.subObjSort(loRecords, "値")

@@ -389,7 +389,7 @@ err:
         On Error GoTo err
         If funcTrim(hv和暦) <> "" Then
             ' Reads gyymmdd, so 3640107 gives 19890107.
-            Return funcLng(AppSetup.MoDate.func日付変換(funcTrim(hv和暦), 5, 1, "", 0, True, False, 4))
+            Return funcLng(AppSetup.MoDate.func日付変換(funcTrim(hv和暦), 5, 1, "", 0, False, False, 4))
         End If
 err:
         Return 0
@@ -428,10 +428,10 @@ err:
     Public Function ckf和暦日付(hv和暦 As Object) As Boolean
         '和暦日付チェック
         On Error GoTo err
-        If funcTrim(hv和暦) <> 0 Then
+        If funcTrim(hv和暦) <> "" Then
             ' Exit Function leaves the default False, meaning valid. A zero result or an error
             ' gives True.
-            If funcLng(AppSetup.MoDate.func日付変換(funcStr(hv和暦), 8, 1, "", 0, True, False, 4)) Then Exit Function
+            If funcLng(AppSetup.MoDate.func日付変換(funcStr(hv和暦), 8, 1, "", 0, False, False, 4)) Then Exit Function
             Return True
         End If
 err:
