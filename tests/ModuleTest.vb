@@ -8,6 +8,13 @@ Public Class ModuleTest
     End Sub
 
     <Fact>
+    Public Sub ByteCutsKeepWholeCharacters()
+        Assert.Equal("あ ", AppSetup.MoType.funcLeftB("あい", 3))
+        Assert.Equal("い ", AppSetup.MoType.funcMidB("あいう", 3, 3))
+        Assert.Equal(" い", AppSetup.MoType.funcRightB("あい", 3))
+    End Sub
+
+    <Fact>
     Public Sub SortKeepsRecordsWithEqualValues()
         Dim loRecords As Collection = funcRecords()
         AppSetup.MoCollCtl.subObjSort(loRecords, "値")

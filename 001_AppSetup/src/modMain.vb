@@ -144,12 +144,12 @@ Module MoShell
     Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, <MarshalAs(UnmanagedType.LPStr)> ByVal lpOperation As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFile As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpParameters As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
 
     Public Function funcExplore(Optional ByRef hsDir As String = "") As Boolean
-        ' An empty path is passed to ShellExecute unchanged.
-        ShellExecute(0, "explore", hsDir, vbNullString, vbNullString, SW_SHOWDEFAULT)
+        ' An empty path is passed to ShellExecute unchanged. Above 32 means success.
+        Return ShellExecute(0, "explore", hsDir, vbNullString, vbNullString, SW_SHOWDEFAULT) > 32
     End Function
 
     Public Function funcUrl(Optional ByRef hsUrl As String = "") As Boolean
-        ShellExecute(0, "open", hsUrl, vbNullString, vbNullString, SW_SHOWDEFAULT)
+        Return ShellExecute(0, "open", hsUrl, vbNullString, vbNullString, SW_SHOWDEFAULT) > 32
     End Function
 
 End Module
@@ -591,10 +591,11 @@ L0:
             End If
 
             Dim hsTemp As String = hsWork
-            ' A comparison showing more bytes than lstrlen counts means the cut is not kept as is.
+            ' A cut that splits a double-byte character decodes its lone first byte to more bytes
+            ' than were taken, so the cut is not kept as is.
             ' One byte fewer is taken and a space is appended, so the result is still arg2 bytes
             ' wide. Example: arg2 = 3 gives 2 bytes plus a space.
-            If System.Text.Encoding.GetEncoding("Shift_JIS").GetBytes(hsWork).Length > lstrlen(hsTemp) Then
+            If System.Text.Encoding.GetEncoding("Shift_JIS").GetBytes(hsWork).Length > funcInt(arg2) Then
                 funcMidB = System.Text.Encoding.GetEncoding("Shift_JIS").GetString(hbData, arg1 - 1, funcInt(arg2) - 1) & " "
             Else
                 funcMidB = funcStr(hsWork)
@@ -638,10 +639,10 @@ L0:
 
             Dim hsTemp As String = hsWork
 
-            ' Same rule as funcMidB. When the counts differ, arg1 - 1 bytes are taken and a space
-            ' is appended, keeping the width at arg1 bytes. Example: arg1 = 5 gives 4 bytes plus a
-            ' space.
-            If System.Text.Encoding.GetEncoding("Shift_JIS").GetBytes(hsWork).Length > lstrlen(hsTemp) Then
+            ' Same rule as funcMidB. When the cut splits a character, arg1 - 1 bytes are taken and
+            ' a space is appended, keeping the width at arg1 bytes. Example: arg1 = 5 gives 4 bytes
+            ' plus a space.
+            If System.Text.Encoding.GetEncoding("Shift_JIS").GetBytes(hsWork).Length > arg1 Then
                 funcLeftB = System.Text.Encoding.GetEncoding("Shift_JIS").GetString(hbData, 0, arg1 - 1) & " "
             Else
                 funcLeftB = funcStr(hsWork)
@@ -684,9 +685,10 @@ L0:
 
             Dim hsTemp As String = hsWork
 
-            If System.Text.Encoding.GetEncoding("Shift_JIS").GetBytes(hsWork).Length > lstrlen(hsTemp) Then
+            ' A cut that starts inside a double-byte character does not decode to the string's end.
+            If Not funcStr(StrArg).EndsWith(hsWork, StringComparison.Ordinal) Then
                 ' Here the space pads on the left, so right-aligned byte columns keep their width.
-                funcRightB = " " & System.Text.Encoding.GetEncoding("Shift_JIS").GetString(hbData, hbData.Length - (arg1 + 1), arg1)
+                funcRightB = " " & System.Text.Encoding.GetEncoding("Shift_JIS").GetString(hbData, hbData.Length - (arg1 - 1), arg1 - 1)
             Else
                 funcRightB = funcStr(hsWork)
             End If
