@@ -23,15 +23,22 @@ Public Class SetupTest
     End Sub
 
     <Fact>
-    Public Sub SetupEndsSilentlyWhenTheFolderDialogIsCancelled()
+    Public Sub SetupAsksForATitleAndEndsSilentlyWhenTheFolderDialogIsCancelled()
         subReset()
         Using loForm As New AppSetup.FoAppSetup
             loForm.Show()
             subPump(300)
+            ' Without a title nothing is copied: only the title is asked for.
+            subAnswer(DialogResult.OK)
+            funcCall(loForm, "BTN_Setup_Click", loForm, EventArgs.Empty)
+            Assert.Equal(1, lsShown.Count)
+            Assert.Contains("表示画面タイトルを入力して下さい。", lsShown(0))
+
+            loForm.TXT_Title.Text = "資産台帳"
             subAnswer(DialogResult.Yes)
             subAnswer(DialogResult.Cancel)
             funcCall(loForm, "BTN_Setup_Click", loForm, EventArgs.Empty)
-            Assert.Equal(2, lsShown.Count)
+            Assert.Equal(3, lsShown.Count)
             Assert.True(loForm.Visible)
         End Using
     End Sub

@@ -17,6 +17,12 @@ Public Class FoAppSetup
         Dim LC_MSG As String
         Dim LC_Folder As String
 
+        ' The title names the folder and the shortcut, so it is asked for first.
+        If Trim(TXT_Title.Text) = "" Then
+            MoMsgBox.funcMsgBox("表示画面タイトルを入力して下さい。", MoMsgBox.clBox注意, TXT_Title)
+            Exit Sub
+        End If
+
         LC_MSG = "アプリケーションセットアップを行います。よろしいですか？"
 
         If MoMsgBox.funcMsgBox(LC_MSG, MsgBoxStyle.YesNo + MsgBoxStyle.Question, Nothing) = vbYes Then
