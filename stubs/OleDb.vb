@@ -14,6 +14,7 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbConnection
         Public Property ConnectionString As String
         Friend loSqlite As SqliteConnection
+        Friend loPending As OleDbTransaction
 
         Shared Sub New()
             SqliteFunction.RegisterFunction(GetType(JetStrConv))
@@ -50,27 +51,36 @@ Namespace Global.System.Data.OleDb
         Friend Sub New(hoConnection As OleDbConnection)
             loConnection = hoConnection
             loTransaction = hoConnection.loSqlite.BeginTransaction()
+            hoConnection.loPending = Me
         End Sub
-
-        Public Function Begin() As OleDbTransaction
-            Return New OleDbTransaction(loConnection)
-        End Function
 
         Public Sub Commit()
             loTransaction.Commit()
+            loConnection.loPending = Nothing
         End Sub
 
         Public Sub Rollback()
             loTransaction.Rollback()
+            loConnection.loPending = Nothing
         End Sub
     End Class
 
     Public Class OleDbCommand
         Implements IDisposable
         Private loCommand As SqliteCommand
+        Private loConnection As OleDbConnection
+        Public Property Transaction As OleDbTransaction
 
         Public Sub New(hsSQL As String, hoConnection As OleDbConnection)
+            loConnection = hoConnection
             loCommand = New SqliteCommand(funcJetSQL(hsSQL, hoConnection), hoConnection.loSqlite)
+        End Sub
+
+        ''' <summary>As OLE DB: while the connection has a pending transaction, a command must carry it.</summary>
+        Friend Sub subTransactionCheck()
+            If loConnection.loPending IsNot Nothing AndAlso Transaction IsNot loConnection.loPending Then
+                Throw New InvalidOperationException("接続に保留中のトランザクションがあるため、コマンドにトランザクションが必要です。")
+            End If
         End Sub
 
         Public Property CommandTimeout As Integer
@@ -89,6 +99,7 @@ Namespace Global.System.Data.OleDb
         End Property
 
         Public Function ExecuteNonQuery() As Integer
+            subTransactionCheck()
             Return loCommand.ExecuteNonQuery()
         End Function
 
@@ -169,6 +180,7 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Function Fill(hoTable As DataTable) As Integer
+            loCommand.subTransactionCheck()
             Using loAdapter As New SqliteDataAdapter(loCommand.propCommand)
                 Return loAdapter.Fill(hoTable)
             End Using

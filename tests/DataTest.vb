@@ -44,4 +44,18 @@ Public Class DataTest
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ATransactionIsCommittedOrRolledBack()
+        Using loApp As New FensarioApp(RecordTest.csRows)
+            loApp.funcOpen()
+            Assert.True(Fensario.MoAdoNet.funcAdoBeginTrans())
+            Assert.True(Fensario.MoAdoNet.funcAdoExecSQL("INSERT INTO TBL_管理情報 (ＩＤ,名称上段) VALUES (3,'後藤')"))
+            Assert.True(Fensario.MoAdoNet.funcAdoRollbackTrans())
+            Assert.True(Fensario.MoAdoNet.funcAdoBeginTrans())
+            Assert.True(Fensario.MoAdoNet.funcAdoExecSQL("INSERT INTO TBL_管理情報 (ＩＤ,名称上段) VALUES (4,'加藤')"))
+            Assert.True(Fensario.MoAdoNet.funcAdoCommitTrans())
+            Assert.Equal("4", loApp.funcSql("SELECT GROUP_CONCAT(ＩＤ) FROM TBL_管理情報 WHERE ＩＤ>2;"))
+        End Using
+    End Sub
+
 End Class

@@ -19,6 +19,7 @@ Friend Class ClAdoNet
                 loDT = New DataTable
             End If
             Dim loCommand As New Data.OleDb.OleDbCommand(lsSQL, goConnect)
+            loCommand.Transaction = goTrans
             ' -1 keeps the provider's default timeout; 0 means wait with no limit.
             If hiTimeOut > -1 Then loCommand.CommandTimeout = hiTimeOut
             Dim loAdp As New Data.OleDb.OleDbDataAdapter(loCommand)

@@ -3,6 +3,7 @@ Imports System.Data.OleDb
 Module MoAdoNet
     Public goConnect As New OleDbConnection                                     'ADO用DBコネクト情報
     Public gsConnect As String
+    Public goTrans As OleDbTransaction                                          'ADO用トランザクション
     ''' <summary>
     ''' Cleared before each operation so the status checks reflect only that operation.
     ''' </summary>
@@ -53,6 +54,7 @@ Exit_Proc:
         ' Pending window messages are handled before the statement blocks the UI thread.
         Call Application.DoEvents()
         Dim loCMD As New OleDbCommand(hsSQL, goConnect)
+        loCMD.Transaction = goTrans
         loCMD.ExecuteNonQuery()
         funcAdoExecSQL = Not (funcAdoError())
 Exit_Proc:
@@ -80,7 +82,7 @@ Exit_Proc:
     Function funcAdoBeginTrans() As Boolean
         On Error GoTo Exit_Proc
         Call subAdoErrClear()
-        goConnect.BeginTransaction.Begin()
+        goTrans = goConnect.BeginTransaction()
         funcAdoBeginTrans = Not (funcAdoError())
 Exit_Proc:
         On Error GoTo 0
@@ -90,7 +92,7 @@ Exit_Proc:
         On Error GoTo Exit_Proc
         Call subAdoErrClear()
 
-        goConnect.BeginTransaction.Commit()
+        goTrans.Commit()
         funcAdoCommitTrans = Not (funcAdoError())
 Exit_Proc:
         On Error GoTo 0
@@ -100,7 +102,7 @@ Exit_Proc:
         On Error GoTo Exit_Proc
         Call subAdoErrClear()
 
-        goConnect.BeginTransaction.Rollback()
+        goTrans.Rollback()
         funcAdoRollbackTrans = Not (funcAdoError())
 Exit_Proc:
         On Error GoTo 0
