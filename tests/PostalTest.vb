@@ -44,6 +44,11 @@ Public Class PostalTest
             funcCall(loMain, "TXT_EData2_LostFocus", loMain.TXT_EData2, EventArgs.Empty)
             Assert.Equal("東京都千代田区千代田", loMain.TXT_EData3.Text)
             Assert.Equal("東京都千代田区千代田", loApp.funcSql("SELECT 住所 FROM TBL_管理情報 WHERE ＩＤ=2;"))
+            ' A code with no match leaves the address as it is.
+            loMain.TXT_EData2.Text = "0009"
+            funcCall(loMain, "TXT_EData2_LostFocus", loMain.TXT_EData2, EventArgs.Empty)
+            Assert.Equal("東京都千代田区千代田", loMain.TXT_EData3.Text)
+            Assert.Equal("0009|東京都千代田区千代田", loApp.funcSql("SELECT 郵便番号子,住所 FROM TBL_管理情報 WHERE ＩＤ=2;"))
 
             ' Three towns: 選択, a double-click and キャンセル in FoYubin.
             Dim lasList() As Object = Nothing

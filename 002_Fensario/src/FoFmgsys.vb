@@ -894,8 +894,7 @@ Public Class FoFmgsys
   End Sub
   ''' <summary>
   ''' The postal code key is the two boxes joined, for example "123" and "4567" give "1234567". With
-  ''' more than one match the user chooses in FoYubin. The Else branch also runs when nothing
-  ''' matched.
+  ''' more than one match the user chooses in FoYubin. With no match the address stays as it is.
   ''' </summary>
   Private Sub subYubin()
     Dim loAdoNet As New ClAdoNet
@@ -927,7 +926,7 @@ Public Class FoFmgsys
       If funcFormGet("FoYubin", "選択") <> "" Then
         subSetText(TXT_EData3, funcFormGet("FoYubin", "選択"), False)
       End If
-    Else
+    ElseIf loCollection.Count = 1 Then
       subSetText(TXT_EData3, funcColGet(loCollection, Nothing, 1, Nothing), False)
     End If
     If loCollection Is Nothing Then
@@ -1050,12 +1049,13 @@ Public Class FoFmgsys
     bmp0.Dispose()
     g1.Dispose()
 
+    If Not hoPictureBox.Image Is Nothing Then hoPictureBox.Image.Dispose()
     hoPictureBox.Image = bmp1
   End Sub
   Private Sub BTN_Pictuer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTN_Pictuer.Click
     Dim lsReadFile As String
     lsReadFile = funcFileGet("画像選択", _
-                             "画像ファイル|*.bmp;*.jpg;*.jpag;*.png|すべてのファイル|*.*", _
+                             "画像ファイル|*.bmp;*.jpg;*.jpeg;*.png|すべてのファイル|*.*", _
                              1, _
                              "::{450D8FBA-AD25-11D0-98A8-0800361B1103}")
     If lsReadFile = "" Then
