@@ -579,9 +579,7 @@ catch_ステートメント:
     '　戻値：ARG1 - I - アクティブなタブの名称返す
     '========================================================================================================
     Private Function funcTabName(ByVal hoControl As TabControl) As String
-        Dim lsTabName As String
-        lsTabName = hoControl.SelectedTab.Name
-        Return lsTabName
+        Return hoControl.SelectedTab.Name
     End Function
 
     '========================================================================================================
@@ -699,9 +697,7 @@ catch_ステートメント:
     '　戻値：ARG1 - I - テキストの配置を返す
     '========================================================================================================
     Private Function funcTextAlign(ByVal hoControl As TextBox) As HorizontalAlignment
-        Dim lsTextAlign As HorizontalAlignment
-        lsTextAlign = hoControl.TextAlign
-        Return lsTextAlign
+        Return hoControl.TextAlign
     End Function
 
     '========================================================================================================
@@ -724,9 +720,7 @@ catch_ステートメント:
     '　備考：
     '========================================================================================================
     Private Function funcListIndex(ByVal hoControl As ListBox) As Int32
-        Dim liIndex As Int32
-        liIndex = hoControl.SelectedIndex
-        Return liIndex
+        Return hoControl.SelectedIndex
     End Function
 
     '========================================================================================================
@@ -736,9 +730,7 @@ catch_ステートメント:
     '　備考：
     '========================================================================================================
     Private Function funcComboIndex(ByVal hoControl As ComboBox) As Int32
-        Dim liIndex As Int32
-        liIndex = hoControl.SelectedIndex
-        Return liIndex
+        Return hoControl.SelectedIndex
     End Function
 
     '========================================================================================================
@@ -748,9 +740,7 @@ catch_ステートメント:
     '　備考：
     '========================================================================================================
     Private Function funcCheckChecked(ByVal hoControl As CheckBox) As Boolean
-        Dim lbIsChecked As Boolean
-        lbIsChecked = hoControl.Checked
-        Return lbIsChecked
+        Return hoControl.Checked
     End Function
 
     '========================================================================================================
@@ -760,9 +750,7 @@ catch_ステートメント:
     '　備考：
     '========================================================================================================
     Private Function funcRadioChecked(ByVal hoControl As RadioButton) As Boolean
-        Dim lbIsChecked As Boolean
-        lbIsChecked = hoControl.Checked
-        Return lbIsChecked
+        Return hoControl.Checked
     End Function
 
     '========================================================================================================

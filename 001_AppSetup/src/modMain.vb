@@ -537,8 +537,6 @@ L0:
     Public Function funcMid(ByVal StrArg As String, ByVal arg1 As Integer, Optional ByVal arg2 As Object = Nothing, Optional ByVal hbTrim As Boolean = False) As String
 
         Err.Clear()
-
-        Dim hsRet As String = ""
         On Error GoTo L0
 
         ' Without arg2 this returns the rest of the string from character arg1. Positions are in
@@ -590,7 +588,6 @@ L0:
                 hsWork = System.Text.Encoding.GetEncoding("Shift_JIS").GetString(hbData, arg1 - 1, funcInt(arg2))
             End If
 
-            Dim hsTemp As String = hsWork
             ' A cut that splits a double-byte character decodes its lone first byte to more bytes
             ' than were taken, so the cut is not kept as is.
             ' One byte fewer is taken and a space is appended, so the result is still arg2 bytes
@@ -637,8 +634,6 @@ L0:
                 hsWork = System.Text.Encoding.GetEncoding("Shift_JIS").GetString(hbData, 0, arg1)
             End If
 
-            Dim hsTemp As String = hsWork
-
             ' Same rule as funcMidB. When the cut splits a character, arg1 - 1 bytes are taken and
             ' a space is appended, keeping the width at arg1 bytes. Example: arg1 = 5 gives 4 bytes
             ' plus a space.
@@ -682,8 +677,6 @@ L0:
             Else
                 hsWork = System.Text.Encoding.GetEncoding("Shift_JIS").GetString(hbData, hbData.Length - arg1, arg1)
             End If
-
-            Dim hsTemp As String = hsWork
 
             ' A cut that starts inside a double-byte character does not decode to the string's end.
             If Not funcStr(StrArg).EndsWith(hsWork, StringComparison.Ordinal) Then
@@ -729,10 +722,7 @@ L0:
     ''/// </summary>
     Public Function funcUCase(ByVal hv文字 As Object) As String
 
-        Dim hs文字 As String
-
-        hs文字 = UCase(Trim(funcStr(hv文字)))
-        funcUCase = hs文字
+        funcUCase = UCase(Trim(funcStr(hv文字)))
 
     End Function
 
@@ -741,10 +731,7 @@ L0:
     ''/// </summary>
     Public Function funcLCase(ByVal hv文字 As Object) As String
 
-        Dim hs文字 As String
-
-        hs文字 = LCase(Trim(funcStr(hv文字)))
-        funcLCase = hs文字
+        funcLCase = LCase(Trim(funcStr(hv文字)))
 
     End Function
 
