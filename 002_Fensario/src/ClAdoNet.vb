@@ -8,7 +8,7 @@ Friend Class ClAdoNet
         End Set
     End Property
     Public Function funcQuery(Optional hiTimeOut As Integer = -1) As Boolean
-        Dim llRet As Boolean = False
+        Dim lbRet As Boolean = False
         Try
             ' The cursor goes back to row 0 and the previous result is dropped before the query
             ' runs, even when the query then fails.
@@ -26,10 +26,10 @@ Friend Class ClAdoNet
             loAdp.Fill(loDT)
             loAdp.Dispose()
             loCommand.Dispose()
-            llRet = True
+            lbRet = True
         Catch ex As Exception
         End Try
-        Return llRet
+        Return lbRet
     End Function
     Public ReadOnly Property propDBCount As Integer
         Get
@@ -46,23 +46,22 @@ Friend Class ClAdoNet
     ''' end of data; it returns False only after advancing one row.
     ''' </summary>
     Public Function funcNext() As Boolean
-        Dim llRet As Boolean = False
+        Dim lbRet As Boolean = False
         Try
             If liIndex < loDT.Rows.Count - 1 Then
                 liIndex += 1
             Else
-                llRet = True
+                lbRet = True
             End If
         Catch ex As Exception
-            llRet = True
+            lbRet = True
         End Try
-        Return llRet
+        Return lbRet
     End Function
     Default Public Property ffldItem(hsName As String) As Object
         Get
             ' Throws when the table has no rows, because row 0 does not exist.
-            Dim loRet As Object = loDT.Rows(liIndex).Item(hsName)
-            Return loRet
+            Return loDT.Rows(liIndex).Item(hsName)
         End Get
         Set(value As Object)
             loDT.Rows(liIndex).Item(hsName) = value
@@ -70,35 +69,31 @@ Friend Class ClAdoNet
     End Property
     Public ReadOnly Property propFieldMax As Integer
         Get
-            Dim liRet As Integer = loDT.Columns.Count
-            Return liRet
+            Return loDT.Columns.Count
         End Get
     End Property
     Public ReadOnly Property propFieldName(hlField As Integer) As Object
         Get
             ' Returns the DataColumn itself; read ColumnName for the text.
-            Dim loRet As Object = loDT.Columns.Item(hlField)
-            Return loRet
+            Return loDT.Columns.Item(hlField)
         End Get
     End Property
     Public ReadOnly Property propFieldNo(hlField As Integer) As Object
         Get
-            Dim loRet As Object = loDT.Rows(liIndex).Item(hlField)
-            Return loRet
+            Return loDT.Rows(liIndex).Item(hlField)
         End Get
     End Property
     Public Function funcSQL() As Boolean
-        Dim llRet As Boolean = funcAdoExecSQL(lsSQL)
-        Return llRet
+        Return funcAdoExecSQL(lsSQL)
     End Function
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
         liIndex = 0
     End Sub
     Public Sub New()
         MyBase.New()
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
-    Private Sub Class_Terminate_Renamed()
+    Private Sub Class_Terminate()
         If loDT IsNot Nothing Then
             loDT = Nothing
         End If
