@@ -1,7 +1,7 @@
 '========================================================================================================
 '　Stand-in for one member of Mono's Visual Basic runtime, Strings.StrConv, compiled into Fensario off
 '　Windows. Given Wide (or Narrow) with Hiragana (or Katakana), Mono's StrConv widens but leaves the
-'　kana as they were: "ｽｽﾞｷ" gives "スズキ", where Windows gives "すずき". The name search (F2) needs
+'　kana as they were: "ｽｽﾞｷ" gives "スズキ", where Windows gives "すずき". The name search needs
 '　both at once. This widens or narrows first, then hands the rest to the runtime's own StrConv.
 '========================================================================================================
 Namespace Global.Fensario

@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>F12: FoData saves Data.mdb and the Data folder, and restores them.</summary>
+''' <summary>FoData saves Data.mdb and the Data folder, and restores them.</summary>
 Public Class DataTest
 
     <Fact>

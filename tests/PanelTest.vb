@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>F7, F8 and F11: the picture, the address button and the folder panel.</summary>
+''' <summary>The picture, the address button and the folder panel.</summary>
 Public Class PanelTest
 
     <Fact>

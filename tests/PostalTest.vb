@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>F9 and F10: the ken_all.csv import and the postal-code lookup with FoYubin.</summary>
+''' <summary>The ken_all.csv import and the postal-code lookup with FoYubin.</summary>
 Public Class PostalTest
 
     Private Const csKenAll As String =

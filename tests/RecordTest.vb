@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>F3 to F6 and F13: showing, editing, adding and deleting records in FoFmgsys.</summary>
+''' <summary>Showing, editing, adding and deleting records in FoFmgsys.</summary>
 Public Class RecordTest
 
     Friend Const csRows As String =

@@ -1,4 +1,4 @@
-''' <summary>F2: the three search keys, 再表示 and the no-data message.</summary>
+''' <summary>The three search keys, 再表示 and the no-data message.</summary>
 Public Class SearchTest
 
     Private Function funcList(ByVal hoMain As Fensario.FoFmgsys) As Object()
