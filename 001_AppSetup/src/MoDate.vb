@@ -473,25 +473,23 @@ err:
     ''' so both 20240315 and 202403 give 20240301. The month is not checked.
     ''' </summary>
     Public Function func月初日取得(hv西暦 As Object) As Integer
-        Dim viWork As Integer
-        Dim viY As Integer
+        Dim viYM As Integer
         If funcLng(hv西暦) > 999912 Then
-            viY = funcLng(hv西暦) \ 100
+            viYM = funcLng(hv西暦) \ 100
         Else
-            viY = funcLng(hv西暦)
+            viYM = funcLng(hv西暦)
         End If
-        viWork = viY * 100 + 1
-        Return viWork
+        Return viYM * 100 + 1
     End Function
 
     Public Function func月末日取得(hv西暦 As Object) As Integer
         '月末日付を求める関数(Function)
         Dim vdDATE As Date
-        Dim viY As Integer
-        viY = funcLng(hv西暦)
+        Dim viYM As Integer
+        viYM = funcLng(hv西暦)
         ' Values above 999912 are taken as yyyymmdd and cut to yyyymm.
-        If viY > 999912 Then viY = viY \ 100
-        vdDATE = funcDate(funcFormat(viY, "0000\/00") & "/01")
+        If viYM > 999912 Then viYM = viYM \ 100
+        vdDATE = funcDate(funcFormat(viYM, "0000\/00") & "/01")
         ' An invalid yyyymm returns 0.
         If vdDATE = Date.FromOADate(0) Then Return 0
         ' The first of the next month minus one day, so 202402 gives 20240229.

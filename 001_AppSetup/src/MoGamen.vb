@@ -237,11 +237,9 @@ catch_ステートメント:
     Private Function funcColForm(ByRef hoCollection As Microsoft.VisualBasic.Collection, ByVal hvKey1 As Object) As Boolean
 
         On Error GoTo catch_ステートメント
-        Dim lbRtn As Boolean
         Dim lsTest As String
-        lbRtn = True
         lsTest = hoCollection.Item(CStr(hvKey1))
-        Return lbRtn
+        Return True
 catch_ステートメント:
         Return False
     End Function

@@ -784,17 +784,13 @@ L0:
     ''/// </summary>
     Public Function funcIniPut(ByVal hsSection As String, ByVal hsTag As String, ByVal hsIni As String, ByVal hsFileName As String) As Integer
 
-        Dim Length As Integer
-
         ' If any argument is empty, nothing is written and the default 0 is returned, the same as
         ' a failed write.
         If hsSection = "" Or hsTag = "" Or hsFileName = "" Then
             Exit Function
         End If
 
-        Length = WritePrivateProfileString(hsSection, hsTag, hsIni, hsFileName)
-
-        Return Length
+        Return WritePrivateProfileString(hsSection, hsTag, hsIni, hsFileName)
 
     End Function
 
